@@ -692,7 +692,7 @@ Public Class ExtCodec
 
         Dim blDotNetCheck As Boolean = False
 
-        If dotnetcheck(0).Equals("NOT INSTRALL") Then
+        If dotnetcheck(0).Equals("NOT INSTALL") Then
             blDotNetCheck = False
         Else
             For Each line As String In dotnetcheck
