@@ -43,7 +43,21 @@ unsigned int GetPrivateProfileString(const char *section, const char *key, const
     return length;
 }
 
-int WritePrivateProfileString(const char *section, const char *key, const char *value, const char *file)
+/*
+ * VB passes each ByVal String of a Declare by reference (VBByRefStr), and Mono copies it back
+ * reading as many bytes as the string had characters. Cut the text there to whole characters so
+ * that the copy is valid UTF-8; the caller does not use it.
+ */
+static void whole_characters(char *text)
+{
+    char *limit = text + g_utf8_strlen(text, -1), *end = text;
+
+    while (*end && g_utf8_next_char(end) <= limit)
+        end = g_utf8_next_char(end);
+    memset(end, 0, limit - end);
+}
+
+int WritePrivateProfileString(char *section, char *key, char *value, char *file)
 {
     gchar *path = unix_path(file);
     GKeyFile *keys = load(path);
@@ -53,5 +67,9 @@ int WritePrivateProfileString(const char *section, const char *key, const char *
     saved = g_key_file_save_to_file(keys, path, NULL);
     g_key_file_free(keys);
     g_free(path);
+    whole_characters(section);
+    whole_characters(key);
+    whole_characters(value);
+    whole_characters(file);
     return saved;
 }

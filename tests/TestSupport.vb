@@ -21,8 +21,9 @@ Module TestSupport
                                  End Try
                              End Sub)
         ui.SetApartmentState(ApartmentState.STA)
+        ui.IsBackground = True
         ui.Start()
-        ui.Join()
+        If Not ui.Join(TimeSpan.FromMinutes(2)) Then Throw New TimeoutException("The UI thread did not finish; a dialog may be unanswered.")
         If failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(failure).Throw()
     End Sub
 
@@ -31,16 +32,27 @@ Module TestSupport
     ''' returns the texts of those boxes.
     ''' </summary>
     Function Answer(action As Action, ParamArray answers As DialogResult()) As List(Of String)
+        Return Drive(Of Form)(action, Nothing, answers)
+    End Function
+
+    ''' <summary>
+    ''' Runs action; once a dialog of type T is shown, hands it to handle. Message boxes are answered
+    ''' as by Answer, and their texts are returned.
+    ''' </summary>
+    Function Drive(Of T As Form)(action As Action, handle As Action(Of T), ParamArray answers As DialogResult()) As List(Of String)
         Dim texts As New List(Of String)
         Dim pending As New Queue(Of DialogResult)(answers)
-        Dim answered As New HashSet(Of Form)
+        Dim handled As New HashSet(Of Form)
         Using timer As New System.Windows.Forms.Timer With {.Interval = 50}
             AddHandler timer.Tick,
                 Sub()
-                    For Each box In Application.OpenForms.Cast(Of Form).Where(Function(f) f.GetType().Name = "MessageBoxForm").ToList()
-                        If answered.Add(box) Then
-                            texts.Add(CStr(box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box)))
-                            box.DialogResult = If(pending.Count > 0, pending.Dequeue(), DialogResult.OK)
+                    For Each shown In Application.OpenForms.Cast(Of Form).Where(Function(f) f.Visible).ToList()
+                        If shown.GetType().Name = "MessageBoxForm" AndAlso handled.Add(shown) Then
+                            texts.Add(CStr(shown.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(shown)))
+                            shown.DialogResult = If(pending.Count > 0, pending.Dequeue(), DialogResult.OK)
+                        ElseIf TypeOf shown Is T AndAlso handle IsNot Nothing AndAlso shown.Modal AndAlso handled.Add(shown) Then
+                            ' Handled after this tick, so that boxes it opens are answered by later ticks.
+                            shown.BeginInvoke(Sub() handle(CType(shown, T)))
                         End If
                     Next
                 End Sub
