@@ -116,6 +116,14 @@ Module TestSupport
         File.WriteAllLines(New iniReadWriteClass().inifilepath, lines)
     End Sub
 
+    ''' <summary>Types file into an open or save dialog shown by the program, and presses its button.</summary>
+    Sub ChooseFile(dialog As Form, file As String)
+        Dim owner = dialog.GetType().GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dialog)
+        Dim field = Function(name As String) GetType(FileDialog).GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(owner)
+        CType(field("fileNameComboBox"), ComboBox).Text = file
+        CType(field("openSaveButton"), Button).PerformClick()
+    End Sub
+
     Function CallPrivate(target As Object, name As String, ParamArray arguments As Object()) As Object
         Return target.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, arguments)
     End Function
