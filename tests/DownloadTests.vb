@@ -11,27 +11,25 @@ Public Class DownloadTests
         Dim moved = {"codecs.ini", "format.ini", "Sinku.dll"}.Select(Function(name) Path.Combine(programFolder, name)).ToArray()
         Array.ForEach(moved, AddressOf File.Delete)
         Try
-            OnUiThread(Sub()
-                           Dim main = ShowMain()
-                           Dim messages = Drive(Of HelpF)(
-                               Sub() main.DLLダウンロードToolStripMenuItem.PerformClick(),
-                               Sub(dialog)
-                                   Assert.Equal(2, dialog.DLLCheckedList.Items.Count)
-                                   dialog.DLLCheckedList.SelectedIndex = 1
-                                   Assert.Equal(Site & "SINKUSUPERLITE_100.ZIP", dialog.DL_URL.Text)
-                                   dialog.DLLCheckedList.SetItemChecked(0, True)
-                                   dialog.DLLCheckedList.SetItemChecked(1, True)
-                                   dialog.Button1.PerformClick()
-                                   ' The installer's exit is handled once the click has returned.
-                                   Dim waited = Stopwatch.StartNew()
-                                   While New iniReadWriteClass().iniDllUrlGet(3) <> "WINEX32_101.EXE" AndAlso waited.Elapsed.TotalSeconds < 30
-                                       Application.DoEvents()
-                                   End While
-                                   dialog.Wclose.PerformClick()
-                               End Sub)
-                           Assert.Equal({"iniファイルのURLを更新しました", "iniファイルのURLを更新しました"}, messages)
-                           CloseMain(main)
-                       End Sub)
+            WithMain(Sub(main)
+                         Dim messages = Drive(Of HelpF)(
+                             Sub() main.DLLダウンロードToolStripMenuItem.PerformClick(),
+                             Sub(dialog)
+                                 Assert.Equal(2, dialog.DLLCheckedList.Items.Count)
+                                 dialog.DLLCheckedList.SelectedIndex = 1
+                                 Assert.Equal(Site & "SINKUSUPERLITE_100.ZIP", dialog.DL_URL.Text)
+                                 dialog.DLLCheckedList.SetItemChecked(0, True)
+                                 dialog.DLLCheckedList.SetItemChecked(1, True)
+                                 dialog.Button1.PerformClick()
+                                 ' The installer's exit is handled once the click has returned.
+                                 Dim waited = Stopwatch.StartNew()
+                                 While New iniReadWriteClass().iniDllUrlGet(3) <> "WINEX32_101.EXE" AndAlso waited.Elapsed.TotalSeconds < 30
+                                     Application.DoEvents()
+                                 End While
+                                 dialog.Wclose.PerformClick()
+                             End Sub)
+                         Assert.Equal({"iniファイルのURLを更新しました", "iniファイルのURLを更新しました"}, messages)
+                     End Sub)
             Dim ini As New iniReadWriteClass
             Assert.Equal("WINEX32_101.EXE", ini.iniDllUrlGet(3))
             Assert.Equal("SINKUSUPERLITE_101.ZIP", ini.iniDllUrlGet(6))
@@ -44,8 +42,7 @@ Public Class DownloadTests
     <Fact>
     Sub ExtraZipRefusesMissingOrNonZipFiles()
         Dim folder = NewFolder()
-        Dim text = Path.Combine(folder, "text.txt")
-        File.WriteAllText(text, "text")
+        Dim text = TextFile(Path.Combine(folder, "text.txt"))
         Dim extra As New ZipExtraClass
         Assert.False(extra.ExtraZip(Path.Combine(folder, "missing.zip")))
         Assert.False(extra.ExtraZip(text))

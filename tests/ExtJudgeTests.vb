@@ -24,8 +24,7 @@ Public Class ExtJudgeTests
 
     <Fact>
     Sub NonMovieNamedAviIsNotAMovie()
-        Dim text = Path.Combine(NewFolder(), "text.avi")
-        File.WriteAllText(text, "not a movie" & vbLf)
+        Dim text = TextFile(Path.Combine(NewFolder(), "text.avi"))
         Dim judged = Judge(text)
         Assert.Equal("txt", judged(0))
         Assert.False(New ExtCodec().movie_judge(judged(0)))
@@ -34,14 +33,11 @@ Public Class ExtJudgeTests
     <Fact>
     Sub SelectingAFileFillsTheExtensionList()
         Dim movie = MakeAvi(Path.Combine(NewFolder(), "clip.avi"))
-        OnUiThread(Sub()
-                       Dim main = ShowMain()
-                       main.TARGET_FILE.Items.Add(movie)
-                       main.TARGET_FILE.SelectedIndex = 0
-                       Dim shown = main.EXT_INFO.Items.Cast(Of String).Select(Function(s) s.TrimEnd(ChrW(0))).ToArray()
-                       Assert.Equal({"avi", "video/x-msvideo"}, {shown(0), shown(2)})
-                       Assert.StartsWith("RIFF", shown(1))
-                       CloseMain(main)
-                   End Sub)
+        WithMain(Sub(main)
+                     main.TARGET_FILE.SelectedIndex = 0
+                     Dim shown = main.EXT_INFO.Items.Cast(Of String).Select(Function(s) s.TrimEnd(ChrW(0))).ToArray()
+                     Assert.Equal({"avi", "video/x-msvideo"}, {shown(0), shown(2)})
+                     Assert.StartsWith("RIFF", shown(1))
+                 End Sub, movie)
     End Sub
 End Class

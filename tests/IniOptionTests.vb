@@ -8,39 +8,36 @@ Public Class IniOptionTests
         Dim movie = MakeAvi(Path.Combine(folder, "clip [old].avi"))
         WriteIni("[オプション]", "選択ヘッダNo=3", "追加ヘッダ3=OLD", "情報2削除=on", "情報2削除範囲=max")
         Dim before = File.ReadAllText(New iniReadWriteClass().inifilepath)
-        OnUiThread(Sub()
-                       Dim main = ShowMain()
-                       main.TARGET_FILE.Items.Add(movie)
-                       main.TARGET_FILE.SelectedIndex = 0
-                       Assert.Equal("OLD clip [old] [2s mpeg4 320x240].avi", main.renamefile.Text)
+        WithMain(Sub(main)
+                     main.TARGET_FILE.SelectedIndex = 0
+                     Assert.Equal("OLD clip [old] [2s mpeg4 320x240].avi", main.renamefile.Text)
 
-                       Drive(Of OptionF)(Sub() main.RrrToolStripMenuItem.PerformClick(),
-                                         Sub(dialog)
-                                             Assert.True(dialog.Head3Radio.Checked)
-                                             Assert.Equal("OLD", dialog.Head3.Text)
-                                             Assert.True(dialog.Del_InfoCheck2.Checked)
-                                             Assert.True(dialog.DelInfo2RadioMax.Checked)
-                                             dialog.Head3.Text = "CHANGED"
-                                             dialog.Cancel.PerformClick()
-                                         End Sub)
-                       Assert.Equal(before, File.ReadAllText(New iniReadWriteClass().inifilepath))
+                     Drive(Of OptionF)(Sub() main.RrrToolStripMenuItem.PerformClick(),
+                                       Sub(dialog)
+                                           Assert.True(dialog.Head3Radio.Checked)
+                                           Assert.Equal("OLD", dialog.Head3.Text)
+                                           Assert.True(dialog.Del_InfoCheck2.Checked)
+                                           Assert.True(dialog.DelInfo2RadioMax.Checked)
+                                           dialog.Head3.Text = "CHANGED"
+                                           dialog.Cancel.PerformClick()
+                                       End Sub)
+                     Assert.Equal(before, File.ReadAllText(New iniReadWriteClass().inifilepath))
 
-                       Drive(Of OptionF)(Sub() main.RrrToolStripMenuItem.PerformClick(),
-                                         Sub(dialog)
-                                             dialog.Head2Radio.Checked = True
-                                             dialog.Head2.Text = "NEW"
-                                             dialog.Del_InfoCheck1.Checked = True
-                                             dialog.DelInfo1RadioMin.Checked = True
-                                             dialog.Del_InfoCheck3.Checked = True
-                                             dialog.OK.PerformClick()
-                                         End Sub)
-                       Dim ini As New iniReadWriteClass
-                       Assert.Equal("2", ini.iniAddInfoGet(1))
-                       Assert.Equal("NEW", ini.iniAddInfoGet(2))
-                       Assert.Equal({"on", "min", "on", "max", "on"}, Enumerable.Range(1, 5).Select(Function(i) ini.iniDelInfoGet(i)))
-                       Assert.Equal("NEW clip [2s mpeg4 320x240].avi", main.renamefile.Text)
-                       CloseMain(main)
-                   End Sub)
+                     Drive(Of OptionF)(Sub() main.RrrToolStripMenuItem.PerformClick(),
+                                       Sub(dialog)
+                                           dialog.Head2Radio.Checked = True
+                                           dialog.Head2.Text = "NEW"
+                                           dialog.Del_InfoCheck1.Checked = True
+                                           dialog.DelInfo1RadioMin.Checked = True
+                                           dialog.Del_InfoCheck3.Checked = True
+                                           dialog.OK.PerformClick()
+                                       End Sub)
+                     Dim ini As New iniReadWriteClass
+                     Assert.Equal("2", ini.iniAddInfoGet(1))
+                     Assert.Equal("NEW", ini.iniAddInfoGet(2))
+                     Assert.Equal({"on", "min", "on", "max", "on"}, Enumerable.Range(1, 5).Select(Function(i) ini.iniDelInfoGet(i)))
+                     Assert.Equal("NEW clip [2s mpeg4 320x240].avi", main.renamefile.Text)
+                 End Sub, movie)
     End Sub
 
     <Fact>

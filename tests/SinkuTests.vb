@@ -13,20 +13,17 @@ Public Class SinkuTests
         Dim avi = MakeAvi(Path.Combine(folder, "clip.avi"), "320x240", 3)
         Dim mpeg = MakeMpeg(Path.Combine(folder, "mpeg.mpg"), "160x120", 65)
         WriteIni("[オプション]")
-        OnUiThread(Sub()
-                       Dim main = ShowMain()
-                       main.TARGET_FILE.Items.AddRange({avi, mpeg})
-                       main.TARGET_FILE.SelectedIndex = 0
-                       Assert.Equal({"名称：clip.avi", "種別：mpeg4", "解像：320x240", "FPS ：25fps", "比率：4:3",
-                                     "音声：mp3 44100Hz 1ch", "時間：3s", SizeText(avi, "KB", 1024)}, main.MOVIE_INFO.Items.Cast(Of String))
-                       Assert.Equal("clip [3s mpeg4 320x240].avi", main.renamefile.Text)
+        WithMain(Sub(main)
+                     main.TARGET_FILE.SelectedIndex = 0
+                     Assert.Equal({"名称：clip.avi", "種別：mpeg4", "解像：320x240", "FPS ：25fps", "比率：4:3",
+                                   "音声：mp3 44100Hz 1ch", "時間：3s", SizeText(avi, "KB", 1024)}, main.MOVIE_INFO.Items.Cast(Of String))
+                     Assert.Equal("clip [3s mpeg4 320x240].avi", main.renamefile.Text)
 
-                       main.TARGET_FILE.SelectedIndex = 1
-                       Assert.Equal({"名称：mpeg.mpg", "種別：MPEG1", "解像：160x120", "FPS ：25fps", "比率：4:3",
-                                     "音声：mp2 44100Hz 1ch", "時間：1m5s", SizeText(mpeg, "MB", 1048576)}, main.MOVIE_INFO.Items.Cast(Of String))
-                       Assert.Equal("mpeg [1m5s MPEG1 160x120].mpg", main.renamefile.Text)
-                       CloseMain(main)
-                   End Sub)
+                     main.TARGET_FILE.SelectedIndex = 1
+                     Assert.Equal({"名称：mpeg.mpg", "種別：MPEG1", "解像：160x120", "FPS ：25fps", "比率：4:3",
+                                   "音声：mp2 44100Hz 1ch", "時間：1m5s", SizeText(mpeg, "MB", 1048576)}, main.MOVIE_INFO.Items.Cast(Of String))
+                     Assert.Equal("mpeg [1m5s MPEG1 160x120].mpg", main.renamefile.Text)
+                 End Sub, avi, mpeg)
     End Sub
 
     Private Shared Function Facts(container As String, video As String, playtime As Double, size As Integer) As String()

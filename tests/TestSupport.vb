@@ -76,6 +76,21 @@ Module TestSupport
         Answer(Sub() main.Close(), DialogResult.Yes)
     End Sub
 
+    ''' <summary>On a UI thread, shows the main form with listed in its file list, runs check, and closes it.</summary>
+    Sub WithMain(check As Action(Of ExtCodec), ParamArray listed As String())
+        OnUiThread(Sub()
+                       Dim main = ShowMain()
+                       main.TARGET_FILE.Items.AddRange(listed)
+                       check(main)
+                       CloseMain(main)
+                   End Sub)
+    End Sub
+
+    Function TextFile(file As String) As String
+        IO.File.WriteAllText(file, "text")
+        Return file
+    End Function
+
     ''' <summary>A new empty folder for one test.</summary>
     Function NewFolder() As String
         Dim folder = Path.Combine(Path.GetTempPath(), "extdicision-" & Guid.NewGuid().ToString("N"))
