@@ -15,15 +15,15 @@ Public Class ShellApplication
     ' folder is a path, or a special folder, whose numbers match the shell's own.
     Public Function [NameSpace](ByVal folder As Object) As ShellFolder
         If TypeOf folder Is String Then
-            Return New ShellFolder(Me, CStr(folder))
+            Return New ShellFolder(CStr(folder))
         End If
-        Return New ShellFolder(Me, Environment.GetFolderPath(CType(folder, Environment.SpecialFolder)))
+        Return New ShellFolder(Environment.GetFolderPath(CType(folder, Environment.SpecialFolder)))
     End Function
 
     ' Opens file as Explorer opens a zip: in a window showing it as a folder; show 0 hides it.
     Public Sub ShellExecute(ByVal file As String, Optional ByVal arguments As Object = Nothing, Optional ByVal directory As Object = Nothing, Optional ByVal operation As Object = Nothing, Optional ByVal show As Object = 1)
         SyncLock shellWindows
-            shellWindows.Add(New ShellWindow(New IShellFolderViewDual([NameSpace](file)), CInt(show) <> 0))
+            shellWindows.Add(New ShellWindow(New IShellFolderViewDual(Me, [NameSpace](file)), CInt(show) <> 0))
         End SyncLock
     End Sub
 
@@ -48,25 +48,19 @@ End Class
 
 ' Named as the shell's own view type, which ZipExtraClass looks for in TypeName.
 Public Class IShellFolderViewDual
+    Public ReadOnly Application As ShellApplication
     Public ReadOnly Folder As ShellFolder
 
-    Public Sub New(ByVal shown As ShellFolder)
+    Public Sub New(ByVal shell As ShellApplication, ByVal shown As ShellFolder)
+        Application = shell
         Folder = shown
     End Sub
-
-    Public ReadOnly Property Application() As ShellApplication
-        Get
-            Return Folder.Application
-        End Get
-    End Property
 End Class
 
 Public Class ShellFolder
-    Public ReadOnly Application As ShellApplication
     Public ReadOnly Self As ShellFolderItem
 
-    Public Sub New(ByVal shell As ShellApplication, ByVal folderPath As String)
-        Application = shell
+    Public Sub New(ByVal folderPath As String)
         Self = New ShellFolderItem(folderPath)
     End Sub
 

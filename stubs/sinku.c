@@ -6,7 +6,6 @@
 #include <iconv.h>
 #include <stdio.h>
 #include <string.h>
-#include <strings.h>
 #include <sys/stat.h>
 #include <libavformat/avformat.h>
 #include <libavutil/avstring.h>
@@ -47,6 +46,7 @@ static const struct { const char *name; int type; } containers[] = {
 
 static char data_folder[512];
 
+/* The version of the libavformat that reads the files, as MMmm00. */
 int GetDllVersion(void)
 {
     unsigned version = avformat_version();

@@ -23,10 +23,7 @@ Public Class MainFormTests
                      main.TARGET_FILE.SelectedIndex = 0
                      Assert.NotEmpty(main.MOVIE_INFO.Items)
                      main.クリアToolStripMenuItem1.PerformClick()
-                     Assert.Empty(main.TARGET_FILE.Items)
-                     Assert.Empty(main.EXT_INFO.Items)
-                     Assert.Empty(main.MOVIE_INFO.Items)
-                     Assert.Equal("", main.renamefile.Text)
+                     AssertCleared(main)
                  End Sub, movie)
     End Sub
 

@@ -143,10 +143,7 @@ Public Class MainJobTests
                      Assert.Contains("時間：4s", main.MOVIE_INFO.Items.Cast(Of String))
                      File.Delete(movie)
                      Assert.Equal({"対象ファイルが存在しません"}, Answer(Sub() main.最新情報に更新ToolStripMenuItem.PerformClick()))
-                     Assert.Empty(main.TARGET_FILE.Items)
-                     Assert.Empty(main.EXT_INFO.Items)
-                     Assert.Empty(main.MOVIE_INFO.Items)
-                     Assert.Equal("", main.renamefile.Text)
+                     AssertCleared(main)
                  End Sub, movie)
     End Sub
 

@@ -10,14 +10,14 @@ Public Class SinkuTests
     <Fact>
     Sub SelectedMoviesShowTheirFactsAndName()
         Dim folder = NewFolder()
-        Dim avi = MakeAvi(Path.Combine(folder, "clip.avi"), "320x240", 3)
+        Dim avi = MakeAvi(Path.Combine(folder, "動画.avi"), "320x240", 3)
         Dim mpeg = MakeMpeg(Path.Combine(folder, "mpeg.mpg"), "160x120", 65)
         WriteIni("[オプション]")
         WithMain(Sub(main)
                      main.TARGET_FILE.SelectedIndex = 0
-                     Assert.Equal({"名称：clip.avi", "種別：mpeg4", "解像：320x240", "FPS ：25fps", "比率：4:3",
+                     Assert.Equal({"名称：動画.avi", "種別：mpeg4", "解像：320x240", "FPS ：25fps", "比率：4:3",
                                    "音声：mp3 44100Hz 1ch", "時間：3s", SizeText(avi, "KB", 1024)}, main.MOVIE_INFO.Items.Cast(Of String))
-                     Assert.Equal("clip [3s mpeg4 320x240].avi", main.renamefile.Text)
+                     Assert.Equal("動画 [3s mpeg4 320x240].avi", main.renamefile.Text)
 
                      main.TARGET_FILE.SelectedIndex = 1
                      Assert.Equal({"名称：mpeg.mpg", "種別：MPEG1", "解像：160x120", "FPS ：25fps", "比率：4:3",

@@ -86,6 +86,14 @@ Module TestSupport
                    End Sub)
     End Sub
 
+    ''' <summary>The file list, both info lists and the proposed name are empty.</summary>
+    Sub AssertCleared(main As ExtCodec)
+        Assert.Empty(main.TARGET_FILE.Items)
+        Assert.Empty(main.EXT_INFO.Items)
+        Assert.Empty(main.MOVIE_INFO.Items)
+        Assert.Equal("", main.renamefile.Text)
+    End Sub
+
     Function TextFile(file As String) As String
         IO.File.WriteAllText(file, "text")
         Return file
