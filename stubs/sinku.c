@@ -104,6 +104,7 @@ void GetFileInfoAuto(FILE_INFO *info)
     char path[1024];
     AVFormatContext *format = NULL;
     const AVStream *video = NULL;
+    enum AVCodecID codec;
     struct stat st;
     int result;
     size_t i;
@@ -130,10 +131,10 @@ void GetFileInfoAuto(FILE_INFO *info)
     }
 
     /* MPEG streams are named by their video's version; others by the demuxer's first name. */
-    if (!strncmp(format->iformat->name, "mpeg", 4) && video &&
-        (video->codecpar->codec_id == AV_CODEC_ID_MPEG1VIDEO || video->codecpar->codec_id == AV_CODEC_ID_MPEG2VIDEO))
-        snprintf(info->container, sizeof(info->container), "MPEG%d",
-                 video->codecpar->codec_id == AV_CODEC_ID_MPEG1VIDEO ? 1 : 2);
+    codec = video ? video->codecpar->codec_id : AV_CODEC_ID_NONE;
+    if (!strncmp(format->iformat->name, "mpeg", 4) &&
+        (codec == AV_CODEC_ID_MPEG1VIDEO || codec == AV_CODEC_ID_MPEG2VIDEO))
+        snprintf(info->container, sizeof(info->container), "MPEG%d", codec == AV_CODEC_ID_MPEG1VIDEO ? 1 : 2);
     else
         snprintf(info->container, sizeof(info->container), "%.*s",
                  (int)strcspn(format->iformat->name, ","), format->iformat->name);

@@ -36,11 +36,26 @@ int WinExGetVersion(void)
     return magic_version();
 }
 
+/* libmagic with its database, loaded once at the first call. */
+static magic_t judge(void)
+{
+    static magic_t cookie;
+
+    if (!cookie) {
+        cookie = magic_open(MAGIC_NONE);
+        if (cookie && magic_load(cookie, NULL) != 0) {
+            magic_close(cookie);
+            cookie = NULL;
+        }
+    }
+    return cookie;
+}
+
 int WinExGetInfo(const char *fileName, int nBuff, tExInfo *data, unsigned int flag)
 {
     char *path = strdup(fileName);
     unsigned char *head = malloc(nBuff > 0 ? nBuff : 1);
-    magic_t cookie = magic_open(MAGIC_NONE);
+    magic_t cookie = judge();
     FILE *file;
     size_t length = 0;
     const char *mime;
@@ -57,7 +72,8 @@ int WinExGetInfo(const char *fileName, int nBuff, tExInfo *data, unsigned int fl
         length = fread(head, 1, nBuff > 0 ? nBuff : 0, file);
         fclose(file);
     }
-    if (file && length > 0 && magic_load(cookie, NULL) == 0) {
+    if (file && length > 0 && cookie) {
+        magic_setflags(cookie, MAGIC_NONE);
         copy(data->szExInfo1, sizeof(data->szExInfo1), magic_buffer(cookie, head, length));
         magic_setflags(cookie, MAGIC_MIME_TYPE);
         mime = magic_buffer(cookie, head, length);
@@ -72,7 +88,6 @@ int WinExGetInfo(const char *fileName, int nBuff, tExInfo *data, unsigned int fl
                 snprintf(data->szFileEx, sizeof(data->szFileEx), "%.*s", (int)strcspn(ext, "/"), ext);
         }
     }
-    magic_close(cookie);
     free(head);
     free(path);
     return data->szFileEx[0] != '\0';
