@@ -149,43 +149,34 @@ Public Class MainJobTests
 
     <Fact>
     Sub ShowLogWithoutALogReportsE23()
-        Dim before = Environment.CurrentDirectory
-        Environment.CurrentDirectory = NewFolder()
-        Try
-            WithMain(Sub(main)
-                         Assert.Equal({"ログファイルが存在しません"}, Answer(Sub() main.ログを表示ToolStripMenuItem.PerformClick()))
-                     End Sub)
-        Finally
-            Environment.CurrentDirectory = before
-        End Try
+        InNewCurrentFolder(Sub() WithMain(Sub(main)
+                                              Assert.Equal({"ログファイルが存在しません"}, Answer(Sub() main.ログを表示ToolStripMenuItem.PerformClick()))
+                                          End Sub))
     End Sub
 
     <Fact>
     Sub LogPastTenMegabytesRotates()
-        Dim before = Environment.CurrentDirectory
-        Environment.CurrentDirectory = NewFolder()
-        Try
-            Dim rotate = Sub()
-                             Dim logging As New LoggingSaveClass
-                             logging.LogSet("line")
-                             logging.LogSwitch()
-                         End Sub
-            File.WriteAllBytes("Extdicision.log", New Byte(10 * 1024 * 1024 - 1) {})
-            rotate()
-            Assert.True(File.Exists("Extdicision.log"))
-            Assert.False(File.Exists("Extdicision_09.log"))
+        InNewCurrentFolder(
+            Sub()
+                Dim rotate = Sub()
+                                 Dim logging As New LoggingSaveClass
+                                 logging.LogSet("line")
+                                 logging.LogSwitch()
+                             End Sub
+                File.WriteAllBytes("Extdicision.log", New Byte(10 * 1024 * 1024 - 1) {})
+                rotate()
+                Assert.True(File.Exists("Extdicision.log"))
+                Assert.False(File.Exists("Extdicision_09.log"))
 
-            File.WriteAllBytes("Extdicision.log", New Byte(10 * 1024 * 1024) {})
-            File.WriteAllText("Extdicision_01.log", "one")
-            File.WriteAllText("Extdicision_02.log", "two")
-            File.WriteAllText("Extdicision_09.log", "nine")
-            rotate()
-            Assert.False(File.Exists("Extdicision.log"))
-            Assert.Equal(10 * 1024 * 1024 + 1, New FileInfo("Extdicision_09.log").Length)
-            Assert.Equal("nine", File.ReadAllText("Extdicision_08.log"))
-            Assert.Equal("two", File.ReadAllText("Extdicision_01.log"))
-        Finally
-            Environment.CurrentDirectory = before
-        End Try
+                File.WriteAllBytes("Extdicision.log", New Byte(10 * 1024 * 1024) {})
+                File.WriteAllText("Extdicision_01.log", "one")
+                File.WriteAllText("Extdicision_02.log", "two")
+                File.WriteAllText("Extdicision_09.log", "nine")
+                rotate()
+                Assert.False(File.Exists("Extdicision.log"))
+                Assert.Equal(10 * 1024 * 1024 + 1, New FileInfo("Extdicision_09.log").Length)
+                Assert.Equal("nine", File.ReadAllText("Extdicision_08.log"))
+                Assert.Equal("two", File.ReadAllText("Extdicision_01.log"))
+            End Sub)
     End Sub
 End Class

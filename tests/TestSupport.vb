@@ -94,6 +94,17 @@ Module TestSupport
         Assert.Equal("", main.renamefile.Text)
     End Sub
 
+    ''' <summary>Runs action with a new empty folder as the current folder, where the program keeps its log.</summary>
+    Sub InNewCurrentFolder(action As Action)
+        Dim before = Environment.CurrentDirectory
+        Environment.CurrentDirectory = NewFolder()
+        Try
+            action()
+        Finally
+            Environment.CurrentDirectory = before
+        End Try
+    End Sub
+
     Function TextFile(file As String) As String
         IO.File.WriteAllText(file, "text")
         Return file
