@@ -111,7 +111,7 @@ Partial Class ExtCodec
         Me.編集ToolStripMenuItem.Font = New System.Drawing.Font("MS UI Gothic", 9.0!)
         Me.編集ToolStripMenuItem.Name = "編集ToolStripMenuItem"
         Me.編集ToolStripMenuItem.ShortcutKeyDisplayString = ""
-        Me.編集ToolStripMenuItem.ShortcutKeys = CType((System.Windows.Forms.Keys.Alt Or System.Windows.Forms.Keys.C), System.Windows.Forms.Keys)
+        Me.編集ToolStripMenuItem.ShortcutKeys = CType((System.Windows.Forms.Keys.Alt Or System.Windows.Forms.Keys.E), System.Windows.Forms.Keys)
         Me.編集ToolStripMenuItem.Size = New System.Drawing.Size(56, 20)
         Me.編集ToolStripMenuItem.Text = "編集(&E)"
         '
@@ -144,7 +144,7 @@ Partial Class ExtCodec
         '
         Me.RrrToolStripMenuItem.Image = My.Resources.Resources.options
         Me.RrrToolStripMenuItem.Name = "RrrToolStripMenuItem"
-        Me.RrrToolStripMenuItem.ShortcutKeys = CType((System.Windows.Forms.Keys.Alt Or System.Windows.Forms.Keys.H), System.Windows.Forms.Keys)
+        Me.RrrToolStripMenuItem.ShortcutKeys = CType((System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.H), System.Windows.Forms.Keys)
         Me.RrrToolStripMenuItem.Size = New System.Drawing.Size(224, 22)
         Me.RrrToolStripMenuItem.Text = "ファイル名変更の設定(&H)"
         '

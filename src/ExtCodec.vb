@@ -6,8 +6,8 @@ Public Class ExtCodec
     Dim args As String() 'D&Dファイル名配列
     ''' <summary>
     ''' Comma-separated indexes of renamed entries, such as "0,3", or Nothing when there are none.
-    ''' It is reset on load and on a new drop, because the indexes refer to the list contents at the
-    ''' time of the rename.
+    ''' It is reset on load, on a new drop and on a file opened from the menu, because the indexes
+    ''' refer to the list contents at the time of the rename.
     ''' </summary>
     Dim change_name_index As String 'マウスオーバー変名ファイルインデックス
 
@@ -102,6 +102,7 @@ Public Class ExtCodec
 
                 '該当のデータは青に！
                 If recno.CompareTo(e.Index.ToString) = 0 Then
+                    brs.Dispose()
                     brs = New SolidBrush(Drawing.Color.Blue)
                 End If
             Next
@@ -109,6 +110,7 @@ Public Class ExtCodec
 
         '選択されていれば前景色で描画（色反転表示されるように）
         If (e.State And DrawItemState.Selected) <> 0 Then
+            brs.Dispose()
             brs = New SolidBrush(e.ForeColor)
         End If
 
@@ -178,6 +180,7 @@ Public Class ExtCodec
             Dim strArray(0) As String
             strArray(0) = fname
             args = strArray
+            change_name_index = Nothing
             TARGET_FILE_Initial() '新規args値によるTARGETの書き換え
 
         End If
@@ -437,7 +440,7 @@ Public Class ExtCodec
                         strBatLine = String.Format("REM 変更エラー {0}→{1}", _
                             old_fnameduno, _
                             new_fnameduno)
-                    ElseIf strNewFileFullPath.CompareTo(old_fnameduno) = 0 Then
+                    ElseIf wide.quote_add(strNewFileFullPath).CompareTo(old_fnameduno) = 0 Then
                         strBatLine = String.Format("REM 変更不要エラー {0}→{1}", _
                             old_fnameduno, _
                             new_fnameduno)
@@ -875,7 +878,7 @@ Public Class ExtCodec
             End If
 
             If IniFileRead(val, 1) AndAlso IniFileRead(val, 2) Then
-                ' TrimStart drops the leading space that removal 7 leaves.
+                ' TrimStart drops any space at the start of the name.
                 ret_filename = Option_info(ret_filename.TrimStart, 1)
             End If
 
@@ -1004,7 +1007,7 @@ Public Class ExtCodec
                 End If
 
                 ' Runs only when a double space is present. Each word is joined with a leading
-                ' space, so "a  c" becomes " a c".
+                ' space, which the Trim below drops, so "a  c" becomes "a c".
                 If index = 7 AndAlso filename.IndexOf("  ") >= 0 Then
 
                     Dim lim As Char = " "c
@@ -1019,7 +1022,7 @@ Public Class ExtCodec
 
                     Next
 
-                    filename = rtn.TrimEnd()
+                    filename = rtn.Trim()
 
                 End If
 

@@ -55,9 +55,9 @@ Friend Class ExtjudgeClass
     Private Function getextstr(ByRef dat As tExInfo) As String()
         Dim extstr(2) As String
 
-        extstr(0) = System.Text.Encoding.GetEncoding(932).GetString(dat.szFileEx)
-        extstr(1) = System.Text.Encoding.GetEncoding(932).GetString(dat.szExInfo1)
-        extstr(2) = System.Text.Encoding.GetEncoding(932).GetString(dat.szExInfo2)
+        extstr(0) = System.Text.Encoding.GetEncoding(932).GetString(dat.szFileEx).TrimEnd(ChrW(0))
+        extstr(1) = System.Text.Encoding.GetEncoding(932).GetString(dat.szExInfo1).TrimEnd(ChrW(0))
+        extstr(2) = System.Text.Encoding.GetEncoding(932).GetString(dat.szExInfo2).TrimEnd(ChrW(0))
         Return extstr
     End Function
     Public Function Extjudge(ByVal filename As String) As String()

@@ -176,9 +176,10 @@ Public Class HelpF
                 extstr(i) = String.Format("{0}\{1}", extdir, sinkuustr(i))
                 If System.IO.File.Exists(extstr(i)) Then
                     sinkuudir = execstr & "\" & sinkuustr(i)
-                    If System.IO.File.Exists(sinkuudir) = False Then
-                        System.IO.File.Move(extstr(i), sinkuudir)
+                    If System.IO.File.Exists(sinkuudir) Then '既存ファイルがある場合には消去
+                        System.IO.File.Delete(sinkuudir)
                     End If
+                    System.IO.File.Move(extstr(i), sinkuudir)
                 End If
             Next
         Catch ex As Exception
@@ -273,6 +274,9 @@ Public Class HelpF
         Return True
     End Function
     Private Sub po_Exited(ByVal sender As Object, ByVal e As System.EventArgs)
+        Dim po As System.Diagnostics.Process = CType(sender, System.Diagnostics.Process)
+        RemoveHandler po.Exited, AddressOf po_Exited
+        po.Dispose()
         IniUpdate(0)
         System.Threading.Thread.Sleep(1000)
         ChkListUpdate()

@@ -9,9 +9,9 @@ Public Class LoggingSaveClass
     Private logb As StringBuilder
     Public Sub New()
         fname = "Extdicision"
-        ' This is a relative name, so the rotation checks and display resolve it against the
-        ' current directory, while the listener writes into the executable directory.
-        logfile = String.Format("{0}.log", fname)
+        ' The listener below writes into the executable directory, so the rotation checks and
+        ' display look there too, whatever the current directory.
+        logfile = Path.Combine(System.Windows.Forms.Application.StartupPath, String.Format("{0}.log", fname))
         logb = New StringBuilder
         logb.Length = 0
 
@@ -56,7 +56,8 @@ Public Class LoggingSaveClass
                 Dim fsize As Double = fileInfo.Length / 1024 / 1024
                 ' Rotates only above 10 MB: for example, 10,485,761 bytes gives 10.000001.
                 If fsize > 10 Then
-                    Dim shi As String = String.Format("{0}_01.log", fname)
+                    Dim logbase As String = Path.Combine(Path.GetDirectoryName(logfile), fname)
+                    Dim shi As String = String.Format("{0}_01.log", logbase)
                     ' _01 holds the oldest archive and is dropped first, because File.Move fails
                     ' when the target exists.
                     If File.Exists(shi) Then
@@ -73,15 +74,15 @@ Public Class LoggingSaveClass
                         str1 = str1.PadLeft(2, "0"c)
                         str2 = (i - 1).ToString
                         str2 = str2.PadLeft(2, "0"c)
-                        str3 = String.Format("{0}_{1}.log", fname, str1)
-                        idxstr = String.Format("{0}_{1}.log", fname, str2)
+                        str3 = String.Format("{0}_{1}.log", logbase, str1)
+                        idxstr = String.Format("{0}_{1}.log", logbase, str2)
                         If File.Exists(str3) Then
                             File.Move(str3, idxstr)
                         End If
                     Next
                     str3 = logfile
                     ' The current log becomes _09, the newest of at most nine archives.
-                    idxstr = String.Format("{0}_09.log", fname)
+                    idxstr = String.Format("{0}_09.log", logbase)
                     If File.Exists(str3) Then
                         File.Move(str3, idxstr)
                     End If

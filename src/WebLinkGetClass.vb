@@ -180,8 +180,8 @@ Public Class WebLinkGetClass
         linkstr2 = linkstr.ToLower
         haijo = {"jpg", "jpeg", "gif", "png", "css", "zip", "lzh"}
 
-        If linkstr2.IndexOf("http://") >= 0 Then
-            Extnames = IO.Path.GetExtension(linkstr2)
+        If linkstr2.IndexOf("http://") >= 0 OrElse linkstr2.IndexOf("https://") >= 0 Then
+            Extnames = IO.Path.GetExtension(linkstr2).TrimStart("."c)
             If haijo.Contains(Extnames) Then
                 retstr = True
             End If

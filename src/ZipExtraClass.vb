@@ -61,8 +61,9 @@ Public Class ZipExtraClass
             ' Show command 0 opens the archive folder hidden, so the loop below looks only at
             ' windows that are not visible.
             objShell.ShellExecute(src, , , , 0)      '（2）
-            ' Polls every 100 ms and ends only when a window showing the archive's folder is
-            ' found.
+            ' Polls every 100 ms until a window showing the archive's folder is found. After 10
+            ' seconds without one, the wait ends as a failure, which records E21.
+            Dim polls As Integer = 0
             Do
                 For Each wd In objShell.Windows
                     If wd.Visible Then
@@ -80,7 +81,9 @@ Public Class ZipExtraClass
                 'ループを抜けた場合は、nothingを設定する
                 wd = Nothing
                 Threading.Thread.Sleep(100)
-            Loop
+                polls += 1
+            Loop While polls < 100
+            Throw New TimeoutException()
             '読み込みが完了していない（Busy）場合、完了の状態を表す
             'Readystateが4：Complete　以外の場合は、待機する
 SetVaule:

@@ -9,7 +9,8 @@ Public Class DownloadTests
         PlaceShippedIni()
         Dim programFolder = Application.StartupPath
         Dim moved = {"codecs.ini", "format.ini", "Sinku.dll"}.Select(Function(name) Path.Combine(programFolder, name)).ToArray()
-        Array.ForEach(moved, AddressOf File.Delete)
+        ' Older copies already in the program's folder are replaced.
+        Array.ForEach(moved, Sub(file) IO.File.WriteAllText(file, "old"))
         Try
             WithMain(Sub(main)
                          Dim messages = Drive(Of HelpF)(
@@ -33,7 +34,7 @@ Public Class DownloadTests
             Dim ini As New iniReadWriteClass
             Assert.Equal("WINEX32_101.EXE", ini.iniDllUrlGet(3))
             Assert.Equal("SINKUSUPERLITE_101.ZIP", ini.iniDllUrlGet(6))
-            Assert.All(moved, Sub(file) Assert.True(IO.File.Exists(file), file))
+            Assert.All(moved, Sub(file) Assert.NotEqual("old", IO.File.ReadAllText(file)))
         Finally
             Array.ForEach(moved, AddressOf File.Delete)
         End Try
@@ -54,5 +55,12 @@ Public Class DownloadTests
         Assert.Equal("WINEX32_101.EXE", links.NewFileNameGet(Site, "WINEX32_[0-9]+\.EXE"))
         Assert.Equal("SINKUSUPERLITE_101.ZIP", links.NewFileNameGet(Site & "sinku.html", "SINKUSUPERLITE_[0-9]+\.ZIP"))
         Assert.Equal("", links.NewFileNameGet(Site, "SINKUSUPERLITE_[0-9]+\.ZIP"))
+    End Sub
+
+    <Fact>
+    Sub PageLinksKeepLocalOnesAndOutsideFiles()
+        Dim page = "<a href=""a.html"">a</a> <a href=""http://x.example/b.html"">b</a> <a href=""http://x.example/c.zip"">c</a>" &
+                   "<a href=""https://x.example/d.html"">d</a> <img src=""https://x.example/e.png"">"
+        Assert.Equal({"a.html", "http://x.example/c.zip", "https://x.example/e.png"}, New WebLinkGetClass().LinkImgStrGet(page))
     End Sub
 End Class

@@ -3,7 +3,7 @@ Imports Extdicision
 Public Class ExtJudgeTests
 
     Private Shared Function Judge(file As String) As String()
-        Return New ExtjudgeClass().Extjudge(file).Select(Function(s) s.TrimEnd(ChrW(0))).ToArray()
+        Return New ExtjudgeClass().Extjudge(file)
     End Function
 
     <Fact>
@@ -35,7 +35,7 @@ Public Class ExtJudgeTests
         Dim movie = MakeAvi(Path.Combine(NewFolder(), "clip.avi"))
         WithMain(Sub(main)
                      main.TARGET_FILE.SelectedIndex = 0
-                     Dim shown = main.EXT_INFO.Items.Cast(Of String).Select(Function(s) s.TrimEnd(ChrW(0))).ToArray()
+                     Dim shown = main.EXT_INFO.Items.Cast(Of String).ToArray()
                      Assert.Equal({"avi", "video/x-msvideo"}, {shown(0), shown(2)})
                      Assert.StartsWith("RIFF", shown(1))
                  End Sub, movie)

@@ -64,7 +64,7 @@ Public Class IniOptionTests
         Dim main As New ExtCodec
         WriteIni("[オプション]", "情報2削除=on", "情報2削除範囲=min", "情報3削除=on", "選択ヘッダNo=1", "追加ヘッダ1=PRE")
         Assert.Equal("a  b", main.Option_info("a (x) b", 5))
-        Assert.Equal(" a b", main.Option_info("a  b", 7))
+        Assert.Equal("a b", main.Option_info("a  b", 7))
         Assert.Equal("PRE a [x] b [2s XviD 320x240].avi", main.ret_renamefile("a (y) [x]  b.avi", "2s", "XviD", "320x240", "avi"))
     End Sub
 

@@ -1,5 +1,4 @@
 Imports System.Text
-Imports Microsoft.VisualBasic.Logging
 Imports Extdicision
 
 Public Class MainJobTests
@@ -40,7 +39,7 @@ Public Class MainJobTests
                      Assert.Equal(8, main.MOVIE_INFO.Items.Count)
 
                      main.TARGET_FILE.SelectedIndex = 1
-                     Assert.Equal("txt", main.EXT_INFO.Items(0).ToString().TrimEnd(ChrW(0)))
+                     Assert.Equal("txt", main.EXT_INFO.Items(0))
                      Assert.Empty(main.MOVIE_INFO.Items)
                      Assert.Equal("", main.renamefile.Text)
                  End Sub, "old entry")
@@ -61,7 +60,6 @@ Public Class MainJobTests
         Dim folder = NewFolder()
         Dim text = TextFile(Path.Combine(folder, "first.txt"))
         Dim movie = MakeAvi(Path.Combine(folder, "clip.avi"))
-        Dim log = New FileLogTraceListener() With {.Location = LogFileLocation.ExecutableDirectory, .BaseFileName = "Extdicision"}.FullLogFileName
         WriteIni("[オプション]")
         WithMain(Sub(main)
                      main.TARGET_FILE.SelectedIndex = 1
@@ -73,7 +71,7 @@ Public Class MainJobTests
                      Assert.Equal({text, newPath}, Listed(main))
                      Assert.Equal("1", Renamed(main))
                      Assert.Equal(DrawMode.OwnerDrawFixed, main.TARGET_FILE.DrawMode)
-                     Assert.Contains(String.Format("変更前：{0} 変更後：{1}", movie, newPath), File.ReadAllText(log))
+                     Assert.Contains(String.Format("変更前：{0} 変更後：{1}", movie, newPath), File.ReadAllText(ProgramLog()))
                  End Sub, text, movie)
     End Sub
 
@@ -147,11 +145,20 @@ Public Class MainJobTests
                  End Sub, movie)
     End Sub
 
+    ''' <summary>The log in the program's folder, whatever the current folder.</summary>
+    Private Shared Function ProgramLog(Optional suffix As String = "") As String
+        Return Path.Combine(Application.StartupPath, "Extdicision" & suffix & ".log")
+    End Function
+
     <Fact>
     Sub ShowLogWithoutALogReportsE23()
-        InNewCurrentFolder(Sub() WithMain(Sub(main)
-                                              Assert.Equal({"ログファイルが存在しません"}, Answer(Sub() main.ログを表示ToolStripMenuItem.PerformClick()))
-                                          End Sub))
+        File.Delete(ProgramLog())
+        InNewCurrentFolder(Sub()
+                               File.WriteAllText("Extdicision.log", "another program's log")
+                               WithMain(Sub(main)
+                                            Assert.Equal({"ログファイルが存在しません"}, Answer(Sub() main.ログを表示ToolStripMenuItem.PerformClick()))
+                                        End Sub)
+                           End Sub)
     End Sub
 
     <Fact>
@@ -163,20 +170,25 @@ Public Class MainJobTests
                                  logging.LogSet("line")
                                  logging.LogSwitch()
                              End Sub
-                File.WriteAllBytes("Extdicision.log", New Byte(10 * 1024 * 1024 - 1) {})
-                rotate()
-                Assert.True(File.Exists("Extdicision.log"))
-                Assert.False(File.Exists("Extdicision_09.log"))
+                Try
+                    File.WriteAllBytes(ProgramLog(), New Byte(10 * 1024 * 1024 - 1) {})
+                    rotate()
+                    Assert.True(File.Exists(ProgramLog()))
+                    Assert.False(File.Exists(ProgramLog("_09")))
 
-                File.WriteAllBytes("Extdicision.log", New Byte(10 * 1024 * 1024) {})
-                File.WriteAllText("Extdicision_01.log", "one")
-                File.WriteAllText("Extdicision_02.log", "two")
-                File.WriteAllText("Extdicision_09.log", "nine")
-                rotate()
-                Assert.False(File.Exists("Extdicision.log"))
-                Assert.Equal(10 * 1024 * 1024 + 1, New FileInfo("Extdicision_09.log").Length)
-                Assert.Equal("nine", File.ReadAllText("Extdicision_08.log"))
-                Assert.Equal("two", File.ReadAllText("Extdicision_01.log"))
+                    File.WriteAllBytes(ProgramLog(), New Byte(10 * 1024 * 1024) {})
+                    File.WriteAllText(ProgramLog("_01"), "one")
+                    File.WriteAllText(ProgramLog("_02"), "two")
+                    File.WriteAllText(ProgramLog("_09"), "nine")
+                    rotate()
+                    ' The log starts again with the new line only.
+                    Assert.True(New FileInfo(ProgramLog()).Length < 100)
+                    Assert.Equal(10 * 1024 * 1024 + 1, New FileInfo(ProgramLog("_09")).Length)
+                    Assert.Equal("nine", File.ReadAllText(ProgramLog("_08")))
+                    Assert.Equal("two", File.ReadAllText(ProgramLog("_01")))
+                Finally
+                    Array.ForEach(Directory.GetFiles(Application.StartupPath, "Extdicision_0?.log"), AddressOf File.Delete)
+                End Try
             End Sub)
     End Sub
 End Class
