@@ -43,6 +43,9 @@ Public Class LoggingSaveClass
                 ' With the listener's default settings, the file is the base name plus ".log" and
                 ' is appended to.
                 listener.BaseFileName = fname
+                ' LogRotate bounds the file, so the listener's own limit, which drops every
+                ' message once the file passes 5,000,000 bytes, is lifted.
+                listener.MaxFileSize = Long.MaxValue
                 listener.Write(logb)
                 listener.Flush()
             End Using

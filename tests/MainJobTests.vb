@@ -170,10 +170,13 @@ Public Class MainJobTests
                                  logging.LogSet("line")
                                  logging.LogSwitch()
                              End Sub
+                Dim dropArchives = Sub() Array.ForEach(Directory.GetFiles(Application.StartupPath, "Extdicision_0?.log"), AddressOf File.Delete)
+                dropArchives()
                 Try
+                    ' At 10 MB the log is kept, and the new line is added to it.
                     File.WriteAllBytes(ProgramLog(), New Byte(10 * 1024 * 1024 - 1) {})
                     rotate()
-                    Assert.True(File.Exists(ProgramLog()))
+                    Assert.True(New FileInfo(ProgramLog()).Length > 10 * 1024 * 1024)
                     Assert.False(File.Exists(ProgramLog("_09")))
 
                     File.WriteAllBytes(ProgramLog(), New Byte(10 * 1024 * 1024) {})
@@ -187,7 +190,7 @@ Public Class MainJobTests
                     Assert.Equal("nine", File.ReadAllText(ProgramLog("_08")))
                     Assert.Equal("two", File.ReadAllText(ProgramLog("_01")))
                 Finally
-                    Array.ForEach(Directory.GetFiles(Application.StartupPath, "Extdicision_0?.log"), AddressOf File.Delete)
+                    dropArchives()
                 End Try
             End Sub)
     End Sub
