@@ -24,15 +24,15 @@ Partial Class ExtCodec
     Private Sub InitializeComponent()
         Me.TARGET_FILE = New System.Windows.Forms.ListBox()
         Me.MenuStrip1 = New System.Windows.Forms.MenuStrip()
-        Me.終了ToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ファイルToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ファイルを開くToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.一括変更BAT作成ToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
-        Me.終了ToolStripMenuItem2 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.終了ToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.編集ToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.クリアToolStripMenuItem1 = New System.Windows.Forms.ToolStripMenuItem()
         Me.最新情報に更新ToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripMenuItem1 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.RrrToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ファイル名変更の設定ToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ヘルプToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.DLLダウンロードToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.使い方ToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
@@ -65,21 +65,21 @@ Partial Class ExtCodec
         '
         'MenuStrip1
         '
-        Me.MenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.終了ToolStripMenuItem, Me.編集ToolStripMenuItem, Me.ToolStripMenuItem2, Me.ToolStripMenuItem1, Me.ヘルプToolStripMenuItem})
+        Me.MenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ファイルToolStripMenuItem, Me.編集ToolStripMenuItem, Me.ToolStripMenuItem2, Me.ToolStripMenuItem1, Me.ヘルプToolStripMenuItem})
         Me.MenuStrip1.Location = New System.Drawing.Point(0, 0)
         Me.MenuStrip1.Name = "MenuStrip1"
         Me.MenuStrip1.Size = New System.Drawing.Size(663, 24)
         Me.MenuStrip1.TabIndex = 1
         Me.MenuStrip1.Text = "MenuStrip1"
         '
-        '終了ToolStripMenuItem
+        'ファイルToolStripMenuItem
         '
-        Me.終了ToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ファイルを開くToolStripMenuItem, Me.一括変更BAT作成ToolStripMenuItem, Me.終了ToolStripMenuItem2})
-        Me.終了ToolStripMenuItem.Name = "終了ToolStripMenuItem"
-        Me.終了ToolStripMenuItem.ShortcutKeyDisplayString = ""
-        Me.終了ToolStripMenuItem.ShortcutKeys = CType((System.Windows.Forms.Keys.Alt Or System.Windows.Forms.Keys.F), System.Windows.Forms.Keys)
-        Me.終了ToolStripMenuItem.Size = New System.Drawing.Size(66, 20)
-        Me.終了ToolStripMenuItem.Text = "ファイル(&F)"
+        Me.ファイルToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ファイルを開くToolStripMenuItem, Me.一括変更BAT作成ToolStripMenuItem, Me.終了ToolStripMenuItem})
+        Me.ファイルToolStripMenuItem.Name = "ファイルToolStripMenuItem"
+        Me.ファイルToolStripMenuItem.ShortcutKeyDisplayString = ""
+        Me.ファイルToolStripMenuItem.ShortcutKeys = CType((System.Windows.Forms.Keys.Alt Or System.Windows.Forms.Keys.F), System.Windows.Forms.Keys)
+        Me.ファイルToolStripMenuItem.Size = New System.Drawing.Size(66, 20)
+        Me.ファイルToolStripMenuItem.Text = "ファイル(&F)"
         '
         'ファイルを開くToolStripMenuItem
         '
@@ -97,13 +97,13 @@ Partial Class ExtCodec
         Me.一括変更BAT作成ToolStripMenuItem.Size = New System.Drawing.Size(215, 22)
         Me.一括変更BAT作成ToolStripMenuItem.Text = "一括変更BAT作成(&B)"
         '
-        '終了ToolStripMenuItem2
+        '終了ToolStripMenuItem
         '
-        Me.終了ToolStripMenuItem2.Image = My.Resources.Resources.delete
-        Me.終了ToolStripMenuItem2.Name = "終了ToolStripMenuItem2"
-        Me.終了ToolStripMenuItem2.ShortcutKeys = CType((System.Windows.Forms.Keys.Alt Or System.Windows.Forms.Keys.F4), System.Windows.Forms.Keys)
-        Me.終了ToolStripMenuItem2.Size = New System.Drawing.Size(215, 22)
-        Me.終了ToolStripMenuItem2.Text = "終了(&X)"
+        Me.終了ToolStripMenuItem.Image = My.Resources.Resources.delete
+        Me.終了ToolStripMenuItem.Name = "終了ToolStripMenuItem"
+        Me.終了ToolStripMenuItem.ShortcutKeys = CType((System.Windows.Forms.Keys.Alt Or System.Windows.Forms.Keys.F4), System.Windows.Forms.Keys)
+        Me.終了ToolStripMenuItem.Size = New System.Drawing.Size(215, 22)
+        Me.終了ToolStripMenuItem.Text = "終了(&X)"
         '
         '編集ToolStripMenuItem
         '
@@ -135,18 +135,18 @@ Partial Class ExtCodec
         '
         Me.ToolStripMenuItem1.Checked = True
         Me.ToolStripMenuItem1.CheckState = System.Windows.Forms.CheckState.Checked
-        Me.ToolStripMenuItem1.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.RrrToolStripMenuItem})
+        Me.ToolStripMenuItem1.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ファイル名変更の設定ToolStripMenuItem})
         Me.ToolStripMenuItem1.Name = "ToolStripMenuItem1"
         Me.ToolStripMenuItem1.Size = New System.Drawing.Size(76, 20)
         Me.ToolStripMenuItem1.Text = "オプション(&O)"
         '
-        'RrrToolStripMenuItem
+        'ファイル名変更の設定ToolStripMenuItem
         '
-        Me.RrrToolStripMenuItem.Image = My.Resources.Resources.options
-        Me.RrrToolStripMenuItem.Name = "RrrToolStripMenuItem"
-        Me.RrrToolStripMenuItem.ShortcutKeys = CType((System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.H), System.Windows.Forms.Keys)
-        Me.RrrToolStripMenuItem.Size = New System.Drawing.Size(224, 22)
-        Me.RrrToolStripMenuItem.Text = "ファイル名変更の設定(&H)"
+        Me.ファイル名変更の設定ToolStripMenuItem.Image = My.Resources.Resources.options
+        Me.ファイル名変更の設定ToolStripMenuItem.Name = "ファイル名変更の設定ToolStripMenuItem"
+        Me.ファイル名変更の設定ToolStripMenuItem.ShortcutKeys = CType((System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.H), System.Windows.Forms.Keys)
+        Me.ファイル名変更の設定ToolStripMenuItem.Size = New System.Drawing.Size(224, 22)
+        Me.ファイル名変更の設定ToolStripMenuItem.Text = "ファイル名変更の設定(&H)"
         '
         'ヘルプToolStripMenuItem
         '
@@ -327,18 +327,18 @@ Partial Class ExtCodec
     Friend WithEvents EXT_INFO As System.Windows.Forms.ListBox
     Friend WithEvents MOVIE_INFO As System.Windows.Forms.ListBox
     Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
-    Friend WithEvents 終了ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ファイルToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents Button1 As System.Windows.Forms.Button
     Friend WithEvents renamefile As System.Windows.Forms.Label
     Friend WithEvents Label4 As System.Windows.Forms.Label
     Friend WithEvents 一括変更BAT作成ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents 終了ToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents 終了ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ファイルを開くToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents Button2 As System.Windows.Forms.Button
     Friend WithEvents 編集ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents クリアToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents RrrToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ファイル名変更の設定ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents 最新情報に更新ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ヘルプToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents DLLダウンロードToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem

@@ -131,7 +131,7 @@ Public Class ExtCodec
         updatenew()
     End Sub
 
-    Private Sub RrrToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RrrToolStripMenuItem.Click
+    Private Sub ファイル名変更の設定ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ファイル名変更の設定ToolStripMenuItem.Click
         OptionF.ShowDialog(Me)
         OptionF.Dispose()
     End Sub
@@ -141,7 +141,7 @@ Public Class ExtCodec
         All_fName_Change(ary_update)
     End Sub
 
-    Private Sub 終了ToolStripMenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 終了ToolStripMenuItem2.Click
+    Private Sub 終了ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 終了ToolStripMenuItem.Click
         Me.Close()
     End Sub
 

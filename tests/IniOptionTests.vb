@@ -12,7 +12,7 @@ Public Class IniOptionTests
                      main.TARGET_FILE.SelectedIndex = 0
                      Assert.Equal("OLD clip [old] [2s mpeg4 320x240].avi", main.renamefile.Text)
 
-                     Drive(Of OptionF)(Sub() main.RrrToolStripMenuItem.PerformClick(),
+                     Drive(Of OptionF)(Sub() main.ファイル名変更の設定ToolStripMenuItem.PerformClick(),
                                        Sub(dialog)
                                            Assert.True(dialog.Head3Radio.Checked)
                                            Assert.Equal("OLD", dialog.Head3.Text)
@@ -23,7 +23,7 @@ Public Class IniOptionTests
                                        End Sub)
                      Assert.Equal(before, File.ReadAllText(New iniReadWriteClass().inifilepath))
 
-                     Drive(Of OptionF)(Sub() main.RrrToolStripMenuItem.PerformClick(),
+                     Drive(Of OptionF)(Sub() main.ファイル名変更の設定ToolStripMenuItem.PerformClick(),
                                        Sub(dialog)
                                            dialog.Head2Radio.Checked = True
                                            dialog.Head2.Text = "NEW"
