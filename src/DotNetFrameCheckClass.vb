@@ -15,8 +15,6 @@ Public Class DotNetFrameCheckClass
         Dim udir As DirectoryInfo
         Dim Key1Str As String = "SOFTWARE\Microsoft\.NETFramework"
         Dim Key2Str As String = "InstallRoot"
-        Dim DEBUG As Boolean
-        DEBUG = False
 
         regkey1 = Registry.LocalMachine.OpenSubKey(Key1Str)
         path = CType(regkey1.GetValue(Key2Str), String)
@@ -32,7 +30,7 @@ Public Class DotNetFrameCheckClass
         If aryList.Count = 0 Then
             aryList.Add("NOT INSTALL")
         End If
-        Virsioncheck = aryList.ToArray(GetType(String))
+        virsioncheck = aryList.ToArray(GetType(String))
 
     End Function
 

@@ -112,7 +112,7 @@ Public Class ErrMsgClass
         Dim ret As String
         If type.Equals("I") Then
             ret = "情報"
-            Dim result As DialogResult = MessageBox.Show( _
+            MessageBox.Show( _
                str, _
                ret, _
                MessageBoxButtons.OK, _
@@ -120,7 +120,7 @@ Public Class ErrMsgClass
                MessageBoxDefaultButton.Button1)
         ElseIf type.Equals("E") Then
             ret = "エラー"
-            Dim result As DialogResult = MessageBox.Show( _
+            MessageBox.Show( _
                str, _
                ret, _
                MessageBoxButtons.OK, _
@@ -128,7 +128,7 @@ Public Class ErrMsgClass
                MessageBoxDefaultButton.Button1)
         ElseIf type.Equals("W") Then
             ret = "警告"
-            Dim result As DialogResult = MessageBox.Show( _
+            MessageBox.Show( _
                str, _
                ret, _
                MessageBoxButtons.OK, _

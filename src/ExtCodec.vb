@@ -34,7 +34,6 @@ Public Class ExtCodec
         ' errend is set when a startup check fails, so the form then closes without asking.
         If errend = False Then
             Dim result As DialogResult
-            result = New DialogResult
             result = MessageBox.Show("終了しますか？", _
                                     "問い合わせ", _
                                     MessageBoxButtons.YesNo, _
@@ -404,7 +403,6 @@ Public Class ExtCodec
             '変更
             Dim MsgBoxResult As DialogResult
 
-            MsgBoxResult = New DialogResult
             MsgBoxResult = MessageBox.Show("ファイル名を変更しますか？", _
                 "問い合わせ", _
                 MessageBoxButtons.YesNo, _
@@ -550,8 +548,7 @@ Public Class ExtCodec
         FILEFullINFO.Initialize()
         FILEFullINFO.filename_set(FILEFullINFO.fName, str_byte)
         Sinkuu_call.GetFileInfoAuto(FILEFullINFO)
-        Dim tmp As String() = {}
-        ReDim tmp(7)
+        Dim tmp As String()
 
         Dim Sinkuu As New Sinkuu_call
         tmp = Sinkuu.movie_format_toarray(FILEFullINFO)
@@ -658,7 +655,6 @@ Public Class ExtCodec
         Dim wide As New WideUseClass
         Dim i As Integer
         For i = 0 To taisyo.Length - 1
-            tmpstr = Nothing
             tmpstr = taisyo(i)
             If tmpstr.Length > maxlen Then
                 maxlen = tmpstr.Length

@@ -64,33 +64,28 @@ Friend Class ExtjudgeClass
         Dim stInfo As tExInfo
         Dim retInfo As String()
         Dim dllmsg As Integer
-        Dim errmsg As Exception
-        Dim rc As String() = {"", "", ""}
 
-        retInfo = rc
+        retInfo = {"", "", ""}
         stInfo.initialize()
         Try
             dllmsg = WinExGetInfo(filename, 3000, stInfo, 0)
             retInfo = getextstr(stInfo)
         Catch ex As Exception
-            errmsg = ex
             retInfo(0) = "例外発生"
-            retInfo(1) = errmsg.Message
+            retInfo(1) = ex.Message
         End Try
         Return retInfo
     End Function
 
     Public Function Ext_dllcheck(ByRef Msg As String()) As Integer
         Dim winexver As Integer = -1
-        Dim errmsg As Exception
         Try
             winexver = WinExGetVersion()
             Msg(0) = "正常完了"
             Msg(1) = winexver.ToString()
         Catch ex As Exception
-            errmsg = ex
             Msg(0) = "例外発生"
-            Msg(1) = errmsg.Message
+            Msg(1) = ex.Message
         End Try
         Return winexver
     End Function

@@ -13,7 +13,6 @@ Public Class LoggingSaveClass
         ' display look there too, whatever the current directory.
         logfile = Path.Combine(System.Windows.Forms.Application.StartupPath, String.Format("{0}.log", fname))
         logb = New StringBuilder
-        logb.Length = 0
 
     End Sub
     Public Sub LogHead(ByVal Zumenfile As String, ByVal Partsfile As String)

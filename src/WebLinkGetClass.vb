@@ -70,7 +70,7 @@ Public Class WebLinkGetClass
         Catch ex As Exception
         Finally
             If webget IsNot Nothing Then
-                DirectCast(webget, IDisposable).Dispose()
+                webget.Dispose()
             End If
 
         End Try
@@ -103,7 +103,7 @@ Public Class WebLinkGetClass
 
         Finally
             If WebSorce IsNot Nothing Then
-                DirectCast(WebSorce, IDisposable).Dispose()
+                WebSorce.Dispose()
             End If
 
         End Try
