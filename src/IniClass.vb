@@ -57,11 +57,11 @@ Public Class IniClass
 
         ' The buffer holds 256 characters (&H100), so a value of 256 characters or more comes back
         ' cut to 255.
-        Dim strBuffer As Stringbuilder                      ' 読み込み用バッファ変数
-        Dim lCharCount As Uinteger
+        Dim strBuffer As StringBuilder                      ' 読み込み用バッファ変数
+        Dim lCharCount As UInteger
 
         ' 読み込みバッファ変数のメモリを確保しておく
-        strBuffer = New Stringbuilder(BUFF_LEN)
+        strBuffer = New StringBuilder(BUFF_LEN)
 
         ' プロファイル読み込み関数読み込み
         lCharCount = GetPrivateProfileString(lpszSection, lpszEntry, lpszDefault, strBuffer, _
