@@ -137,8 +137,8 @@ Public Class HelpF
     ''' <remarks></remarks>
     Private Function virtion2str(ByVal dllname As String, ByVal dllint As Integer) As String
         Dim virtion_text As String = ""
-        Dim listdll0 As String = "WinEx32.dll"
-        Dim listdll1 As String = "Sinku.dll"
+        Dim listdll0 As String = ExtjudgeClass.DllFile
+        Dim listdll1 As String = Sinkuu_call.DllFile
         If dllname.ToUpper.CompareTo(listdll0.ToUpper) = 0 Then
             Dim dllvir As Double = dllint / 100
             Dim dllvirstr As String = dllvir.ToString
@@ -167,9 +167,9 @@ Public Class HelpF
         Dim execstr As String
         Dim sinkuudir As String
         Dim i As Integer
-        sinkuustr(0) = "codecs.ini"
-        sinkuustr(1) = "format.ini"
-        sinkuustr(2) = "Sinku.dll"
+        sinkuustr(0) = Sinkuu_call.SetupFilec
+        sinkuustr(1) = Sinkuu_call.SetupFilef
+        sinkuustr(2) = Sinkuu_call.DllFile
         execstr = System.Windows.Forms.Application.StartupPath
         Try
             For i = 0 To sinkuustr.Length - 1
