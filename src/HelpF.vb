@@ -64,14 +64,14 @@ Public Class HelpF
     End Sub
     Private Sub dlldisp()
         Me.DL_URL.Text = ""
-        Dim sinkuuri As New UriBuilder("http", winex32url(0), 80, winex32url(2), "")
+        Dim dlluri As New UriBuilder("http", winex32url(0), 80, winex32url(2), "")
         If IsNothing(winex32url(0)) = False AndAlso IsNothing(winex32url(2)) = False AndAlso Me.DLLCheckedList.SelectedIndex = 0 Then
-            Me.DL_URL.Text = sinkuuri.Uri.AbsoluteUri
+            Me.DL_URL.Text = dlluri.Uri.AbsoluteUri
         End If
-        sinkuuri.Host = sinkuurl(0)
-        sinkuuri.Path = sinkuurl(2)
+        dlluri.Host = sinkuurl(0)
+        dlluri.Path = sinkuurl(2)
         If IsNothing(sinkuurl(0)) = False AndAlso IsNothing(sinkuurl(2)) = False AndAlso Me.DLLCheckedList.SelectedIndex = 1 Then
-            Me.DL_URL.Text = sinkuuri.Uri.AbsoluteUri
+            Me.DL_URL.Text = dlluri.Uri.AbsoluteUri
         End If
     End Sub
     Private Sub inireadurl()
@@ -204,32 +204,29 @@ Public Class HelpF
         Dim dllurldir As String
         Dim dllurlfile As String
         Dim dllfile As String
-        Dim dllname As String
         If checkboxNo = 0 Then
             dllurl = winex32url(0)
             dllurldir = ""
             dllurlfile = "WINEX32_[0-9]+\.EXE"
             dllfile = winex32url(2)
             dlldest = "Ex32pk.exe"
-            dllname = "WINEX32_PATH"
         Else
             dllurl = sinkuurl(0)
             dllurldir = sinkuurl(1)
             dllurlfile = "SINKUSUPERLITE_[0-9]+\.ZIP"
             dllfile = sinkuurl(2)
             dlldest = "Sinku.zip"
-            dllname = "SINKU_PATH"
         End If
 
-        Dim sinkuuri As New UriBuilder("http", "", 80, "", "")
-        sinkuuri.Host = dllurl
-        sinkuuri.Path = dllurldir
+        Dim dlluri As New UriBuilder("http", "", 80, "", "")
+        dlluri.Host = dllurl
+        dlluri.Path = dllurldir
         Dim wgc As New WebLinkGetClass()
-        Dim dllNewFileURL As String = wgc.NewFileNameGet(sinkuuri.Uri.AbsoluteUri, dllurlfile)
+        Dim dllNewFileURL As String = wgc.NewFileNameGet(dlluri.Uri.AbsoluteUri, dllurlfile)
         If dllNewFileURL.CompareTo(dllfile) <> 0 Then  'サーバーから現状取得できるファイル名が異なる場合
-            sinkuuri.Path = dllNewFileURL              '新しいバージョニングファイル名を使う
+            dlluri.Path = dllNewFileURL              '新しいバージョニングファイル名を使う
         Else
-            sinkuuri.Path = dllfile
+            dlluri.Path = dllfile
         End If
         dlldir = System.Environment.GetFolderPath(Environment.SpecialFolder.Templates)
         dllDirectry = String.Format("{0}\{1}", dlldir, dlldest)
@@ -238,7 +235,7 @@ Public Class HelpF
         End If
 
         My.Computer.Network.DownloadFile( _
-            sinkuuri.Uri.AbsoluteUri, _
+            dlluri.Uri.AbsoluteUri, _
             dllDirectry, _
             "", _
             "", _
