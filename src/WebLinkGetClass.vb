@@ -22,9 +22,6 @@ Public Class WebLinkGetClass
         Dim Href As String
         Dim aTextArray As ArrayList
 
-        Dim cnt As Integer = 0
-        Dim Cnt2 As Integer = 0
-
         ' A failed download or parse is swallowed and gives "", the same as no matching link.
         Try
 
@@ -41,8 +38,6 @@ Public Class WebLinkGetClass
 
             mathes = reg.Matches(Cntxts)
             aTextArray = New ArrayList()
-            cnt = 0
-            Cnt2 = 0
             For Each Hrefs In mathes
 
                 Href = Hrefs.Groups(1).ToString().ToUpper()
