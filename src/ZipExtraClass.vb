@@ -40,7 +40,7 @@ Public Class ZipExtraClass
 
 
     Public Function ExtraZip(ByVal zippath As String) As Boolean
-        Dim objShell, wd, objDirectory, test, dctory As Object
+        Dim objShell, wd, objDirectory, srcShell, dctory As Object
         Dim fPath As String
         Dim DelPath As String
         Dim Src_Item As Object
@@ -100,8 +100,8 @@ SetVaule:
 
             fPath = dctory.Self.Path
 
-            test = CreateObject("Shell.Application")
-            Src_S = test.NameSpace(Path.GetFullPath(zippath))
+            srcShell = CreateObject("Shell.Application")
+            Src_S = srcShell.NameSpace(Path.GetFullPath(zippath))
             Src_Item = Src_S.Items
 
             DelPath = ""
@@ -125,7 +125,7 @@ SetVaule:
             SumError.errSetMsg("E21", "")
             flag = False
         Finally
-            test = Nothing
+            srcShell = Nothing
             objShell = Nothing
             wd = Nothing
 
